@@ -1,0 +1,56 @@
+Partial Class frmCalendar
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tfrCalendar As VbPowerPack.TaskFrame
+    Friend WithEvents cmbMonth As System.Windows.Forms.ComboBox
+    Friend WithEvents lblFirstMonth As System.Windows.Forms.Label
+    Friend WithEvents lblCurrentYear As System.Windows.Forms.Label
+    Friend WithEvents nmudYears As System.Windows.Forms.NumericUpDown
+    Friend WithEvents tfrPeriod As VbPowerPack.TaskFrame
+    Friend WithEvents lblDays As System.Windows.Forms.Label
+    Friend WithEvents nmudZikl As System.Windows.Forms.NumericUpDown
+    Friend WithEvents rdbtnPeriod As System.Windows.Forms.RadioButton
+    Friend WithEvents rdbtnAuto As System.Windows.Forms.RadioButton
+    Friend WithEvents tfrImages As VbPowerPack.TaskFrame
+    Friend WithEvents ckbBloodDays As System.Windows.Forms.CheckBox
+    Friend WithEvents grbxBloodDays As System.Windows.Forms.GroupBox
+    Friend WithEvents ckbOvulazia As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbBoy As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbGirl As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbBadDays As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbBaby As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbFreeSex As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbNextDay As System.Windows.Forms.CheckBox
+    Friend WithEvents ckbFirstDay As System.Windows.Forms.CheckBox
+    Friend WithEvents SeparatorTool2 As Xceed.SmartUI.Controls.ToolBar.SeparatorTool
+    Friend WithEvents Tool1 As Xceed.SmartUI.Controls.ToolBar.Tool
+    Friend WithEvents Tool5 As Xceed.SmartUI.Controls.ToolBar.Tool
+    Friend WithEvents Tool6 As Xceed.SmartUI.Controls.ToolBar.Tool
+    Friend WithEvents MainMenuItem2 As Xceed.SmartUI.Controls.MenuBar.MainMenuItem
+    Friend WithEvents SeparatorTool3 As Xceed.SmartUI.Controls.ToolBar.SeparatorTool
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents btnNow As Xceed.SmartUI.Controls.ToolBar.Tool
+    Friend WithEvents MainMenuItem4 As Xceed.SmartUI.Controls.MenuBar.MainMenuItem
+    Friend WithEvents MnBack As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents MnNext As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents MnNow As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents pnlnoUser As System.Windows.Forms.Panel
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents ToolTipController1 As DevExpress.Utils.ToolTipController
+    Friend WithEvents imgComment As System.Windows.Forms.ImageList
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents ckbComment As System.Windows.Forms.CheckBox
+    Friend WithEvents tfrStat As VbPowerPack.TaskFrame
+    Friend WithEvents MenuImport2 As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents MenuItem1 As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents CheckMenuItem1 As Xceed.SmartUI.Controls.MenuBar.CheckMenuItem
+    Friend WithEvents PopupMenuItem1 As Xceed.SmartUI.Controls.MenuBar.PopupMenuItem
+    Friend WithEvents MenuExportToZIP As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents MenuImport As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents MenuImportZip As Xceed.SmartUI.Controls.MenuBar.MenuItem
+    Friend WithEvents lblUserWelcome As System.Windows.Forms.Label
+    Friend WithEvents lblEditUser As System.Windows.Forms.Label
+End Class
