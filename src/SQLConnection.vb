@@ -50,6 +50,22 @@ Public Class SQLConnection
 		End Get
 	End Property
 
+	ReadOnly Property UserDataReader(ByVal SQLString As String) As OleDbDataReader
+		Get
+			Return CommandReader(SQLString)
+		End Get
+	End Property
+
+	''' <summary>
+	''' A command on this connection with the values bound, in order, to the ? placeholders.
+	''' </summary>
+	Function Command(ByVal SQLString As String, ByVal ParamArray Values() As Object) As OleDbCommand
+		Command = New OleDbCommand(SQLString, oledbCon)
+		For Each Value As Object In Values
+			Command.Parameters.AddWithValue("?", Value)
+		Next
+	End Function
+
 	ReadOnly Property CommandScalar(ByVal SQLString As String) As Integer
 		Get
 			OleDbcmd.CommandType = CommandType.Text

@@ -46,7 +46,7 @@ Partial Public Class frmCalendar
         End If
     End Sub
 
-    Private Sub ckbBloodDays_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ckbBloodDays_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ckbBloodDays.CheckedChanged
         If ckbBloodDays.CheckState = CheckState.Checked Then
             grbxBloodDays.Enabled = True
         Else
@@ -418,8 +418,6 @@ Partial Public Class frmCalendar
             End If
         End If
         If blnLoginOk And Not strUserID = "" Then
-            SaveUserSettings()
-
             Dim intMonthOleEnd As Short = cmbMonth.SelectedIndex + 1
             Dim intYearsOleEnd As Short = nmudYears.Value
             Dim intI As Short

@@ -51,10 +51,11 @@ Partial Public Class frmCalendar
                     iCurZiklDay += i
                     iMaxZiklCount += 1
                 End If
-                ' Min and max take every interval, including ones left out of the average. They
-                ' start at 28, so max is never below 28 and min never above it.
-                If intMaxZikl < DateDiff(DateInterval.Day, UserDataReader.Item("dtZikl"), dtDate) Then intMaxZikl = DateDiff(DateInterval.Day, UserDataReader.Item("dtZikl"), dtDate)
-                If intMinZikl > DateDiff(DateInterval.Day, UserDataReader.Item("dtZikl"), dtDate) Then intMinZikl = DateDiff(DateInterval.Day, UserDataReader.Item("dtZikl"), dtDate)
+                ' Min and max take every interval, including ones left out of the average. The
+                ' first interval sets both, so they keep 28 only while there is no interval.
+                If intMaxZikl < i Or j = 0 Then intMaxZikl = i
+                If intMinZikl > i Or j = 0 Then intMinZikl = i
+                j += 1
             End If
             dtDate = UserDataReader.Item("dtZikl")
         Loop
@@ -100,20 +101,20 @@ Partial Public Class frmCalendar
         End If
 
 
+        ' The window runs from the day before the selected month's first day to the first day
+        ' of the month nine months on. For September that is August 31 to June 1 of the next
+        ' year.
+        minDate = DateSerial(CInt(nmudYears.Value), cmbMonth.SelectedIndex + 1, 1)
+        minDate = minDate.AddDays(-1)
+
+        If cmbMonth.SelectedIndex + 1 + 9 > 12 Then
+            maxDate = DateSerial(CInt(nmudYears.Value + 1), cmbMonth.SelectedIndex + 1 + 9 - 12, 1)
+        Else
+            maxDate = DateSerial(CInt(nmudYears.Value), cmbMonth.SelectedIndex + 1 + 9, 1)
+        End If
+
         ' Skipped when no cycle start was found, since dtDate then still holds the empty date.
         If IsNothing(dtDate) = False And dtDate <> CDate("0:00:00") Then
-
-            ' The window runs from the day before the selected month's first day to the first day
-            ' of the month nine months on. For September that is August 31 to June 1 of the next
-            ' year.
-            minDate = DateSerial(CInt(nmudYears.Value), cmbMonth.SelectedIndex + 1, 1)
-            minDate = minDate.AddDays(-1)
-
-            If cmbMonth.SelectedIndex + 1 + 9 > 12 Then
-                maxDate = DateSerial(CInt(nmudYears.Value + 1), cmbMonth.SelectedIndex + 1 + 9 - 12, 1)
-            Else
-                maxDate = DateSerial(CInt(nmudYears.Value), cmbMonth.SelectedIndex + 1 + 9, 1)
-            End If
 
             ' When the latest start lies beyond the window, only recorded starts are drawn and
             ' nothing is predicted.
@@ -170,6 +171,8 @@ Partial Public Class frmCalendar
                     GridIndex = m_Cells(i).intParentGridIndex
                     RowIndex = m_Cells(i).intCellIndexRow
                     CellIndex = m_Cells(i).intCellIndexCol
+                    ' A day of the month with no other mark is a 50/50 day once the user has a start.
+                    If dtDate <> Nothing And m_Cells(i).intCellValue > 0 And Array.IndexOf(m_Cells(i).blnWhatIsDay, True) = -1 Then Call FillCellsWhatIsDay("50_50Day", i)
 
                     For j = 0 To UBound(m_Cells(i).strWhatIsDay)
                         If m_Cells(i).blnWhatIsDay(j) = True Then

@@ -84,7 +84,7 @@ Public Class Cryptographer
         cs.Write(bytIn, 0, bytIn.Length)
         cs.Close()
         bytOut = ms.ToArray()
-        encryptedString = unicodeTextConverter.GetString(bytOut)
+        encryptedString = Convert.ToBase64String(bytOut)
         ms.Close()
 
         EncryptData = encryptedString
@@ -104,7 +104,7 @@ Public Class Cryptographer
         Dim bytOut() As Byte
         Dim unicodeTextConverter As UnicodeEncoding = New UnicodeEncoding()
 
-        bytIn = unicodeTextConverter.GetBytes(inputString)
+        bytIn = Convert.FromBase64String(inputString)
         ms = New MemoryStream()
         Dim provider As DES = New DESCryptoServiceProvider()
         cs = New CryptoStream(ms, provider.CreateDecryptor(Key, IV), CryptoStreamMode.Write)
