@@ -175,6 +175,7 @@ Partial Public Class frmCalendar
 
         frmI.rdbImportBase.Checked = True
         frmI.ShowDialog(Me)
+        VisibleDays_Changed(Nothing, Nothing)
     End Sub
 
     Private Sub MenuImportZip_Click(ByVal sender As System.Object, ByVal e As Xceed.SmartUI.SmartItemClickEventArgs) Handles MenuImportZip.Click
@@ -189,8 +190,8 @@ Partial Public Class frmCalendar
             lblUserWelcome.Text = "Пользователь не определен"
 
             readUserProfiles()
-            VisibleDays_Changed(Nothing, Nothing)
         End If
+        VisibleDays_Changed(Nothing, Nothing)
     End Sub
 
     Private Sub MenuExportToZIP_Click(ByVal sender As System.Object, ByVal e As Xceed.SmartUI.SmartItemClickEventArgs) Handles MenuExportToZIP.Click

@@ -4,7 +4,7 @@ Public Class CalendarTests
 
     Private ReadOnly D1 As Date = Date.Today.AddDays(-65)
     Private ReadOnly D2 As Date = D1.AddDays(30)
-    Private ReadOnly D3 As Date = D2.AddDays(28)
+    Private ReadOnly D3 As Date = D2.AddDays(29)
 
     Private Function StartMarked() As frmCalendar
         NewDataFolder()
@@ -21,17 +21,17 @@ Public Class CalendarTests
         For i As Integer = 1 To 2
             Assert.Equal(Color.Red, DayCell(frm, D1).BackColor)
             Assert.Equal(Color.Red, DayCell(frm, D3).BackColor)
-            ' Automatic length: the average of 30 and 28 days.
-            Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(29)).BackColor)
-            Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(58)).BackColor)
-            Assert.Equal(Color.FromArgb(255, 255, 255, 100), DayCell(frm, D3.AddDays(29 - 14)).BackColor)
+            ' Automatic length: the average of 30 and 29 days, rounded to even; ovulation 15 days before.
+            Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(30)).BackColor)
+            Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(60)).BackColor)
+            Assert.Equal(Color.FromArgb(255, 255, 255, 100), DayCell(frm, D3.AddDays(30 - 15)).BackColor)
             Assert.Equal(Color.LightGreen, DayCell(frm, D3.AddDays(2)).BackColor)
             Assert.Equal(Color.Yellow, DayCell(frm, D3.AddDays(7)).BackColor)
             Assert.NotNull(DayCell(frm, D3.AddDays(-2)).BackgroundImage)
             Assert.Equal("Максимальный период - 30 дней.", frm.lblMaxZikl.Text)
-            Assert.Equal("Минимальный период - 28 дней.", frm.lblMinZikl.Text)
-            Assert.Equal("Ваш средний период - 29 дней.", frm.lblMidZikl.Text)
-            Assert.Equal("У Вас сейчас 8-й день периода.", frm.lblDayZikl.Text)
+            Assert.Equal("Минимальный период - 29 дней.", frm.lblMinZikl.Text)
+            Assert.Equal("Ваш средний период - 30 дней.", frm.lblMidZikl.Text)
+            Assert.Equal("У Вас сейчас 7-й день периода.", frm.lblDayZikl.Text)
             Assert.True(frm.rdbtnAuto.Checked)
             frm.Close()
             blnLoginOk = False
@@ -73,7 +73,7 @@ Public Class CalendarTests
 
         Run(frm.ckbBloodDays, "OnClick", EventArgs.Empty)
         Assert.False(frm.grbxBloodDays.Enabled)
-        Assert.Equal(Color.White, DayCell(frm, D3.AddDays(29)).BackColor)
+        Assert.Equal(Color.White, DayCell(frm, D3.AddDays(30)).BackColor)
         frm.ckbBloodDays.Checked = True
         Assert.True(frm.grbxBloodDays.Enabled)
         frm.Close()
@@ -81,6 +81,9 @@ Public Class CalendarTests
         ' Another user has the boxes as the window shows them by default.
         frm = StartCalendar("Вера", "2", True)
         Assert.True(frm.ckbFirstDay.Checked)
+        ShowFrom(frm, Date.Today.AddMonths(-3))
+        Assert.Equal(Color.White, DayCell(frm, D3).BackColor)
+        Assert.Equal("", frm.lblDayZikl.Text)
         frm.Close()
         blnLoginOk = False
         frm = StartCalendar("Анна", "1")
@@ -95,10 +98,10 @@ Public Class CalendarTests
         frm.nmudZikl.Value = 33
         Assert.Equal(33, CInt(Scalar("SELECT intZikl FROM tbluserprofile WHERE intUserID = ?", strUserID)))
         Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(33)).BackColor)
-        Assert.NotEqual(Color.Magenta, DayCell(frm, D3.AddDays(29)).BackColor)
+        Assert.NotEqual(Color.Magenta, DayCell(frm, D3.AddDays(30)).BackColor)
         frm.rdbtnAuto.Checked = True
         Assert.Equal(0, CInt(Scalar("SELECT intZikl FROM tbluserprofile WHERE intUserID = ?", strUserID)))
-        Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(29)).BackColor)
+        Assert.Equal(Color.Magenta, DayCell(frm, D3.AddDays(30)).BackColor)
         frm.Close()
     End Sub
 
@@ -109,7 +112,7 @@ Public Class CalendarTests
         Assert.Equal(DateValue(D3) & " - 1 день цикла - первый день менструального цикла.", frm.lblStatusDay.Text)
         HoverDay(frm, D3.AddDays(7))
         Assert.Equal(DateValue(D3.AddDays(7)) & " - 8 день цикла - условно безопасный день (50 на 50).", frm.lblStatusDay.Text)
-        HoverDay(frm, D3.AddDays(29))
+        HoverDay(frm, D3.AddDays(30))
         Assert.EndsWith(" - 1 день цикла - предполагаемый день цикла.", frm.lblStatusDay.Text)
         frm.Close()
     End Sub

@@ -38,7 +38,9 @@ Public Class DataTests
 
         MarkDays(frm, day2)
         oledbCon.CommandNonQuery("UPDATE tblComment SET txtComment = 'x'")
+        Assert.Equal(Color.Red, DayCell(frm, day2).BackColor)
         Import(archive, True, frm)
+        Assert.NotEqual(Color.Red, DayCell(frm, day2).BackColor)
         Assert.Equal(0, CInt(Scalar("SELECT count(*) FROM tblZikl WHERE dtZikl = ?", day2)))
         Assert.Equal(1, CInt(Scalar("SELECT count(*) FROM tblZikl WHERE dtZikl = ?", day1)))
         Assert.Equal("до", CryptUserData(CStr(Scalar("SELECT txtComment FROM tblComment")), strUserID, False))
@@ -79,10 +81,10 @@ Public Class DataTests
         Import(notDb, True, frm)
         Assert.Contains("не является базой данных", Messages.Last())
 
+        ShowFrom(frm, day1)
         Import(oldFile, False, frm)
         Assert.Equal(1, CInt(Scalar("SELECT count(*) FROM tblZikl")))
         Assert.Equal(2, CInt(Scalar("SELECT count(*) FROM tbluserprofile")))
-        ShowFrom(frm, day1)
         Assert.Equal(Color.Red, DayCell(frm, day1).BackColor)
         Import(oldFile, False, frm)
         Assert.Equal(1, CInt(Scalar("SELECT count(*) FROM tblZikl")))
