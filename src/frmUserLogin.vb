@@ -44,6 +44,7 @@ Public Class frmUserLogin
         For i As Integer = 1 To UBound(msUsers)
             cmbUserName1.Items.Add(msUsers(i).strUserLogin)
         Next
+        If cmbUserName1.Items.Count > 0 Then cmbUserName1.SelectedIndex = 0
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
