@@ -8,6 +8,7 @@ Partial Public Class frmCalendar
         Dim i As Integer
         Dim iUserZikl As Short = 0
         Dim iMaxZiklCount As Short = 0
+        Dim iIntervalCount As Short = 0
         Dim iCurZiklDay As Short
         Dim dtDate As Date
         Dim UserDataReader As OleDbDataReader
@@ -53,9 +54,9 @@ Partial Public Class frmCalendar
                 End If
                 ' Min and max take every interval, including ones left out of the average. The
                 ' first interval sets both, so they keep 28 only while there is no interval.
-                If intMaxZikl < i Or j = 0 Then intMaxZikl = i
-                If intMinZikl > i Or j = 0 Then intMinZikl = i
-                j += 1
+                If intMaxZikl < i Or iIntervalCount = 0 Then intMaxZikl = i
+                If intMinZikl > i Or iIntervalCount = 0 Then intMinZikl = i
+                iIntervalCount += 1
             End If
             dtDate = UserDataReader.Item("dtZikl")
         Loop

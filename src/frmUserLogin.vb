@@ -49,15 +49,12 @@ Public Class frmUserLogin
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
         Dim strName As String = Trim(cmbUserName1.Text)
-        Dim intUserCount As Integer = 0
+        Dim intUserCount As Integer = getUserCountByName(strName)
 
         If strName = "" Or txtPassword1.Text = "" Then
             MsgBox("Введите имя и пароль.", 64, "Вход в программу")
             Exit Sub
         End If
-        For i As Integer = 1 To UBound(msUsers)
-            If String.Compare(msUsers(i).strUserLogin, strName, True) = 0 Then intUserCount = i
-        Next
         If intUserCount > 0 Then
             If getHashWithKey(txtPassword1.Text, "<hash-key>") <> msUsers(intUserCount).btUserPassword Then
                 MsgBox("Вы ввели неверный пароль.", 16, "Пароль неверен")

@@ -73,11 +73,16 @@ Public Module func
         Return 0
     End Function
 
-    Public Function findUserName(ByVal strName As String) As Boolean
+    ''' <summary>The index in msUsers of the user with this name, in any case, 0 when there is none.</summary>
+    Public Function getUserCountByName(ByVal strName As String) As Integer
         For i As Integer = 1 To UBound(msUsers)
-            If String.Compare(msUsers(i).strUserLogin, strName, True) = 0 Then Return True
+            If String.Compare(msUsers(i).strUserLogin, strName, True) = 0 Then Return i
         Next
-        Return False
+        Return 0
+    End Function
+
+    Public Function findUserName(ByVal strName As String) As Boolean
+        Return getUserCountByName(strName) > 0
     End Function
 
     Public Function getHashWithKey(ByVal strText As String, ByVal strKey As String) As String

@@ -144,8 +144,7 @@ Public Class CalendarTests
     <Fact>
     Public Sub LayoutFollowsWindowSize()
         NewDataFolder()
-        OnForm(Of frmUserLogin)(Sub(f) f.btnCancel.PerformClick())
-        Dim frm As frmCalendar = Start()
+        Dim frm As frmCalendar = StartSignedOut()
         Dim grids As Xceed.Grid.GridControl() = CType(Member(frm, "m_grid"), Xceed.Grid.GridControl())
         For Each c In {New With {.W = 1000, .H = 700, .N = 4, .Left5 = 0}, New With {.W = 1000, .H = 900, .N = 6, .Left5 = 282},
                        New With {.W = 1200, .H = 700, .N = 6, .Left5 = 559}, New With {.W = 1200, .H = 900, .N = 9, .Left5 = 559}}

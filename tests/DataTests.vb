@@ -94,8 +94,7 @@ Public Class DataTests
     <Fact>
     Public Sub AboutHelpSiteAndUpdateReachTheOpener()
         NewDataFolder()
-        OnForm(Of frmUserLogin)(Sub(f) f.btnCancel.PerformClick())
-        Dim frm As frmCalendar = Start()
+        Dim frm As frmCalendar = StartSignedOut()
         Dim out As New StringWriter, stdout As TextWriter = Console.Out
         Console.SetOut(out)
         Try

@@ -147,6 +147,12 @@ Friend Module TestUi
         Return Start()
     End Function
 
+    ''' <summary>Opens the main window and cancels the sign-in dialog.</summary>
+    Function StartSignedOut() As frmCalendar
+        OnForm(Of frmUserLogin)(Sub(f) f.btnCancel.PerformClick())
+        Return Start()
+    End Function
+
     ''' <summary>Opens the main window; the sign-in dialog must be answered beforehand.</summary>
     Function Start() As frmCalendar
         Dim frm As New frmCalendar
