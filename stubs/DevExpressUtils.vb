@@ -1,6 +1,7 @@
 ' Stand-in for DevExpress.Utils (ToolTipController), built on Windows Forms.
 ' It has only the members that this program calls. The controller is a plain ToolTip. Its
-' other settings are only kept, except that the style's colours are used.
+' other settings are only kept, except that the style's colours are used; a hint always shows
+' above and to the right of its point, the side that both forms set (TopRight).
 Imports System.ComponentModel
 
 Namespace Global.DevExpress.Utils
@@ -10,6 +11,8 @@ Namespace Global.DevExpress.Utils
 
         Private m_style As ViewStyle
         Private m_hintOwner As Control
+        ' Pixels between the pointer and the hint.
+        Private Const HintGap As Integer = 8
 
         Public Sub New(ByVal container As IContainer)
             MyBase.New(container)
@@ -35,22 +38,26 @@ Namespace Global.DevExpress.Utils
             End Set
         End Property
 
-        ' Shows text at a screen point over the active form, or over the first open form when no form is active.
+        ' Shows text beside a screen point, above it and to its right (ToolTipLocation TopRight), never
+        ' under it, so that the pointer stays over what asked for the hint; not above the screen's top. It is
+        ' shown over the active form, or over the first open form when no form is active.
         Public Sub ShowHint(ByVal text As String, ByVal screenPoint As Point)
             Dim owner As Control = Form.ActiveForm
             If owner Is Nothing AndAlso Application.OpenForms.Count > 0 Then owner = Application.OpenForms(0)
             If owner Is Nothing Then Return
             HideHint()
             m_hintOwner = owner
-            SetToolTip(owner, text)
-            Show(text, owner, owner.PointToClient(screenPoint))
+            ' A ToolTip sizes itself to its text in the default font, with a margin of 4 x 3.
+            Dim height As Integer = TextRenderer.MeasureText(text, Control.DefaultFont).Height + 3
+            Dim corner As New Point(screenPoint.X + HintGap,
+                                    Math.Max(Screen.FromPoint(screenPoint).WorkingArea.Top, screenPoint.Y - HintGap - height))
+            Show(text, owner, owner.PointToClient(corner))
         End Sub
 
-        ' Hides the text that ShowHint showed, and removes it from that form.
+        ' Hides the text that ShowHint showed.
         Public Sub HideHint()
             If m_hintOwner Is Nothing Then Return
             Hide(m_hintOwner)
-            SetToolTip(m_hintOwner, Nothing)
             m_hintOwner = Nothing
         End Sub
     End Class

@@ -108,6 +108,7 @@ Public Class CalendarTests
     <Fact>
     Public Sub HoverShowsDateCycleDayAndKindOfDay()
         Dim frm As frmCalendar = StartMarked()
+        ShowFrom(frm, D3)
         HoverDay(frm, D3)
         Assert.Equal(DateValue(D3) & " - 1 день цикла - первый день менструального цикла.", frm.lblStatusDay.Text)
         HoverDay(frm, D3.AddDays(7))

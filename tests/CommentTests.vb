@@ -41,10 +41,15 @@ Public Class CommentTests
         End Try
         Assert.NotEqual(text2, other)
 
+        ' The hint stays beside the resting pointer, which stays over the day and keeps its status line.
+        Dim hint As Control = HintWindow(frm)
         HoverDay(frm, day1)
-        Assert.Equal(FormatStrVbCrlf(Mid(long1, 1, 500) & " ...", 80), frm.ToolTipController1.GetToolTip(frm))
+        Assert.Equal(FormatStrVbCrlf(Mid(long1, 1, 500) & " ...", 80), hint.Text)
         HoverDay(frm, day2)
-        Assert.Equal(text2, frm.ToolTipController1.GetToolTip(frm))
+        Assert.True(hint.Visible)
+        Assert.Equal(text2, hint.Text)
+        Assert.False(hint.Bounds.Contains(Cursor.Position))
+        Assert.StartsWith(DateValue(day2) & " - ", frm.lblStatusDay.Text)
 
         WriteComment(frm, day2, "Изменено")
         Assert.Equal("Изменено", ReadComment(frm, day2))

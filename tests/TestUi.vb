@@ -182,12 +182,21 @@ Friend Module TestUi
         Settle()
     End Sub
 
-    ''' <summary>Moves the mouse onto the day's cell.</summary>
+    ''' <summary>Moves the pointer off the window, then onto the day's cell, and lets it rest there for a second.</summary>
     Sub HoverDay(ByVal frm As frmCalendar, ByVal day As Date)
         Dim grid As Xceed.Grid.GridControl = Nothing, pt As Point
         DayCell(frm, day, grid, pt)
-        Run(grid, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, pt.X, pt.Y, 0))
+        For Each p As Point In {Point.Empty, grid.PointToScreen(pt)}
+            Cursor.Position = p
+            Dim rested As Date = Now.AddSeconds(0.5)
+            Pump(Function() Now > rested)
+        Next
     End Sub
+
+    ''' <summary>The window in which the form's hint controller shows its text.</summary>
+    Function HintWindow(ByVal frm As frmCalendar) As Control
+        Return CType(GetType(ToolTip).GetField("tooltip_window", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm.ToolTipController1), Control)
+    End Function
 
     ''' <summary>Marks the days as first days of a cycle, answering Yes.</summary>
     Sub MarkDays(ByVal frm As frmCalendar, ByVal ParamArray days() As Date)
