@@ -182,7 +182,7 @@ Friend Module TestUi
         Settle()
     End Sub
 
-    ''' <summary>Moves the pointer off the window, then onto the day's cell, and lets it rest there for a second.</summary>
+    ''' <summary>Moves the pointer off the window, then onto the day's cell, and lets it rest there half a second.</summary>
     Sub HoverDay(ByVal frm As frmCalendar, ByVal day As Date)
         Dim grid As Xceed.Grid.GridControl = Nothing, pt As Point
         DayCell(frm, day, grid, pt)
