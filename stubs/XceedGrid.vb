@@ -438,6 +438,8 @@ Namespace Global.Xceed.Grid
             If hit.Key Is Nothing Then Return
             m_current = hit.Key
             hit.Key.RaiseMouseDown(New MouseEventArgs(e.Button, e.Clicks, e.X - hit.Value.X, e.Y - hit.Value.Y, e.Delta))
+            ' Mono drops this grid's leave while the dialog that the click may open is up: hover from where the pointer is now.
+            Hover(HitTest(PointToClient(Cursor.Position)).Key)
         End Sub
 
         Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)

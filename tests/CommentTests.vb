@@ -5,6 +5,7 @@ Public Class CommentTests
     Private Sub WriteComment(ByVal frm As frmCalendar, ByVal day As Date, ByVal text As String)
         OnForm(Of frmComment)(Sub(f)
                                   f.txtComment.Text = text
+                                  RestPointer(f.btnSave.PointToScreen(New Point(5, 5)))
                                   f.btnSave.PerformClick()
                               End Sub)
         ClickDay(frm, day, MouseButtons.Right)
@@ -51,7 +52,12 @@ Public Class CommentTests
         Assert.False(hint.Bounds.Contains(Cursor.Position))
         Assert.StartsWith(DateValue(day2) & " - ", frm.lblStatusDay.Text)
 
+        ' Changed in the dialog that the pointer went to: back on the day, the pointer shows the new text.
         WriteComment(frm, day2, "Изменено")
+        HoverDay(frm, day2)
+        Assert.True(hint.Visible)
+        Assert.Equal("Изменено", hint.Text)
+        Assert.StartsWith(DateValue(day2) & " - ", frm.lblStatusDay.Text)
         Assert.Equal("Изменено", ReadComment(frm, day2))
         WriteComment(frm, day2, "")
         Assert.Equal(0, CInt(Scalar("SELECT count(*) FROM tblComment WHERE dtDayDate = ?", day2)))

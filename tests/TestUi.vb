@@ -186,11 +186,15 @@ Friend Module TestUi
     Sub HoverDay(ByVal frm As frmCalendar, ByVal day As Date)
         Dim grid As Xceed.Grid.GridControl = Nothing, pt As Point
         DayCell(frm, day, grid, pt)
-        For Each p As Point In {Point.Empty, grid.PointToScreen(pt)}
-            Cursor.Position = p
-            Dim rested As Date = Now.AddSeconds(0.5)
-            Pump(Function() Now > rested)
-        Next
+        RestPointer(Point.Empty)
+        RestPointer(grid.PointToScreen(pt))
+    End Sub
+
+    ''' <summary>Moves the real pointer to the point of the screen and lets it rest there half a second.</summary>
+    Sub RestPointer(ByVal p As Point)
+        Cursor.Position = p
+        Dim rested As Date = Now.AddSeconds(0.5)
+        Pump(Function() Now > rested)
     End Sub
 
     ''' <summary>The window in which the form's hint controller shows its text.</summary>
