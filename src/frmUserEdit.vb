@@ -58,9 +58,9 @@ Public Class frmUserEdit
         'Проверка пароля текущего пользователя
 
         Dim bIsChacksComplited As Boolean = True
-        ' The current password is trimmed, hashed with the same key as the stored one and compared
+        ' The current password is hashed as typed, with the same key as the stored one, and compared
         ' to this user's hash; on a mismatch nothing below runs and no data changes.
-        If getHashWithKey(Trim(InputBox("Для сохранения изменений Вам необходимо ввести Ваш текущий пароль.", "Введите пароль")), _
+        If getHashWithKey(InputBox("Для сохранения изменений Вам необходимо ввести Ваш текущий пароль.", "Введите пароль"), _
                 "<hash-key>") = msUsers(intUserCount).btUserPassword Then
 
             Dim strResult As String = ""

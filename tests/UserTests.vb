@@ -93,11 +93,14 @@ Public Class UserTests
         Assert.Contains("имя уже занято", Messages.Last())
         edit("", "a", "b", False, "olya")
         Assert.Contains("должны быть одинаковы", Messages.Last())
-        edit("Ольга", "new", "new", True, "olya")
+        edit("Оля1", " new ", " new ", True, "olya")
         Assert.Contains("Автологин установлен", Messages.Last())
+        Assert.Equal(getHashWithKey(" new ", "<hash-key>"), msUsers(getUserCountByVector(olya)).btUserPassword)
+        ' The new password is asked for as set, spaces included.
+        edit("Ольга", "", "", True, " new ")
+        Assert.Contains("Имя успешно изменено", Messages.Last())
         Assert.Equal("Ольга", msUsers(getUserCountByVector(olya)).strUserLogin)
         Assert.Contains("Ольга", frm.lblUserWelcome.Text)
-        Assert.Equal(getHashWithKey("new", "<hash-key>"), msUsers(getUserCountByVector(olya)).btUserPassword)
         Assert.Equal(olya, isAutoLogin())
         frm.Close()
 
