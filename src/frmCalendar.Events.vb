@@ -248,16 +248,16 @@ Partial Public Class frmCalendar
                 End If
             Else
                 drResult.Close()
-                Dim dtDateBeficirs As Date = Nothing
+                Dim dtDateBefore As Date = Nothing
                 Dim dtDateAfter As Date = Nothing
 
                 drResult = oledbCon.CommandReader("SELECT TOP 1 dtZikl FROM tblZikl WHERE (intUserID = '" & strUserID _
                                        & "') AND (dtZikl < CDate('" & CellDate & "')) ORDER BY dtZikl Desc")
 
                 If drResult.Read Then
-                    dtDateBeficirs = CType(drResult("dtZikl"), Date)
+                    dtDateBefore = CType(drResult("dtZikl"), Date)
                 Else
-                    dtDateBeficirs = CellDate.AddDays(-28)
+                    dtDateBefore = CellDate.AddDays(-28)
                 End If
                 drResult.Close()
 
@@ -271,7 +271,7 @@ Partial Public Class frmCalendar
                 End If
                 drResult.Close()
 
-                Dim blnMinZikl As Boolean = (DateDiff("d", dtDateBeficirs, CellDate) >= intMinZiklDays) And _
+                Dim blnMinZikl As Boolean = (DateDiff("d", dtDateBefore, CellDate) >= intMinZiklDays) And _
                                             (DateDiff("d", CellDate, dtDateAfter) >= intMinZiklDays)
 
                 If blnMinZikl And CellDate <= Now.Date Then
@@ -282,7 +282,7 @@ Partial Public Class frmCalendar
                         VisibleDays_Changed(sender, e)
                     End If
                 Else
-                    If DateDiff("d", dtDateBeficirs, CellDate) < intMinZiklDays Then
+                    If DateDiff("d", dtDateBefore, CellDate) < intMinZiklDays Then
                         MsgBox("Этот день невозможно сохранить, т.к. от ближайшей ранней даты должно пройти не менее " _
                                & CStr(intMinZiklDays) & " дней!" & vbCrLf & "Выберите более позднюю дату.", _
                                MsgBoxStyle.Exclamation, "Ошибка сохранения")
@@ -358,11 +358,11 @@ Partial Public Class frmCalendar
             If blnLoginOk Then
                 lblStatusDay.Text = lblStatusDay.Text & " - " & m_Cells(intIndexCell).intZiklDay & " день цикла"
 
-                Dim blnTrue As Boolean = True
+                Dim blnNoMark As Boolean = True
                 Dim strComparison As String
                 For intI = 0 To UBound(m_Cells(intIndexCell).blnWhatIsDay)
                     If m_Cells(intIndexCell).blnWhatIsDay(intI) Then
-                        blnTrue = False
+                        blnNoMark = False
                         strComparison = m_Cells(intIndexCell).strWhatIsDay(intI)
 
                         If strComparison = "FirstFutureDay" Then
@@ -381,7 +381,7 @@ Partial Public Class frmCalendar
                     End If
                 Next intI
 
-                If blnTrue Then
+                If blnNoMark Then
                     lblStatusDay.Text = lblStatusDay.Text & " - условно безопасный день (50 на 50)."
                 End If
             End If
@@ -419,19 +419,19 @@ Partial Public Class frmCalendar
             End If
         End If
         If blnLoginOk And Not strUserID = "" Then
-            Dim intMonthOleEnd As Short = cmbMonth.SelectedIndex + 1
-            Dim intYearsOleEnd As Short = nmudYears.Value
+            Dim intMonth As Short = cmbMonth.SelectedIndex + 1
+            Dim intYear As Short = nmudYears.Value
             Dim intI As Short
 
             For intI = 0 To 8
-                If intMonthOleEnd > 12 Then
-                    intMonthOleEnd = 1
-                    intYearsOleEnd = intYearsOleEnd + 1
+                If intMonth > 12 Then
+                    intMonth = 1
+                    intYear = intYear + 1
                 End If
 
-                FillGrid(intI, intMonthOleEnd, intYearsOleEnd)
+                FillGrid(intI, intMonth, intYear)
 
-                intMonthOleEnd = intMonthOleEnd + 1
+                intMonth = intMonth + 1
             Next intI
 
             LoadUserSettings()

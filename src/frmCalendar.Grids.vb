@@ -241,7 +241,7 @@ Partial Public Class frmCalendar
         Dim iRow As Integer, iCol As Integer
         Dim intCountdayOfMonth As Integer, intCountCurrentDay As Integer
         Dim intCounter As Integer
-        Dim intRow As Integer, intCol As Integer
+        Dim intCell As Integer, intFlag As Integer
 
         ' The year for each grid is stored, since a nine-month span can cross into the next year.
         gridYears(iGridIndex) = intYear
@@ -342,9 +342,9 @@ Partial Public Class frmCalendar
         ' This resets the day-type flags for every cell from index 0 to the last cell of this
         ' grid, not only this grid's cells. The bound comes from strWhatIsDay, so blnWhatIsDay
         ' must have at least as many entries.
-        For intRow = 0 To intCounter
-            For intCol = 0 To UBound(m_Cells(intRow).strWhatIsDay, 1)
-                m_Cells(intRow).blnWhatIsDay(intCol) = CType(Nothing, Boolean)
+        For intCell = 0 To intCounter
+            For intFlag = 0 To UBound(m_Cells(intCell).strWhatIsDay, 1)
+                m_Cells(intCell).blnWhatIsDay(intFlag) = CType(Nothing, Boolean)
             Next
         Next
 
@@ -474,7 +474,7 @@ Partial Public Class frmCalendar
 
     Private Sub VisibleDays_Changed(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        Dim iRow As Short, intMonth As Short, intYear As Short
+        Dim iGrid As Short, intMonth As Short, intYear As Short
 
 
         ' Sender may be Nothing. Checkbox states are written to the profile only after a user ID
@@ -509,12 +509,12 @@ Partial Public Class frmCalendar
         ' All nine grids are refilled even when fewer are visible, so a resize can show more
         ' months without a refill. Months roll into the next year. For example, starting at
         ' November 2024, the grids show November 2024 through July 2025.
-        For iRow = 0 To 8
+        For iGrid = 0 To 8
             If intMonth > 12 Then
                 intMonth = 1
                 intYear = CShort((intYear + 1))
             End If
-            Call FillGrid(iRow, intMonth, intYear)
+            Call FillGrid(iGrid, intMonth, intYear)
             intMonth = CShort((intMonth + 1))
         Next
         If blnLoginOk And Not strUserID = "" Then

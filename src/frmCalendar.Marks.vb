@@ -7,9 +7,9 @@ Partial Public Class frmCalendar
     Private Sub InitUser()
         Dim i As Integer
         Dim iUserZikl As Short = 0
-        Dim iMaxZiklCount As Short = 0
+        Dim iZiklDaysCount As Short = 0
         Dim iIntervalCount As Short = 0
-        Dim iCurZiklDay As Short
+        Dim iZiklDaysSum As Short
         Dim dtDate As Date
         Dim UserDataReader As OleDbDataReader
         Dim j As Integer
@@ -34,8 +34,8 @@ Partial Public Class frmCalendar
             UserDataReader.Close()
         End If
 
-        iCurZiklDay = 0
-        iMaxZiklCount = 0
+        iZiklDaysSum = 0
+        iZiklDaysCount = 0
         intMaxZikl = 28
         intMinZikl = 28
         intMidZikl = 28
@@ -49,8 +49,8 @@ Partial Public Class frmCalendar
 
                 i = DateDiff(DateInterval.Day, UserDataReader.Item("dtZikl"), dtDate)
                 If i > intMinZiklDays And i < intMaxZiklDays Then
-                    iCurZiklDay += i
-                    iMaxZiklCount += 1
+                    iZiklDaysSum += i
+                    iZiklDaysCount += 1
                 End If
                 ' Min and max take every interval, including ones left out of the average. The
                 ' first interval sets both, so they keep 28 only while there is no interval.
@@ -60,10 +60,10 @@ Partial Public Class frmCalendar
             End If
             dtDate = UserDataReader.Item("dtZikl")
         Loop
-        If iCurZiklDay > 0 And iMaxZiklCount > 0 Then
+        If iZiklDaysSum > 0 And iZiklDaysCount > 0 Then
             ' Only intervals strictly between intMinZiklDays and intMaxZiklDays count. Intervals
             ' 28 and 29 give 28.5, which Math.Round makes 28.
-            intMidZikl = Math.Round(Math.Round(iCurZiklDay / iMaxZiklCount))
+            intMidZikl = Math.Round(Math.Round(iZiklDaysSum / iZiklDaysCount))
             If intMidZikl > intMaxZiklDays Then
                 intMidZikl = intMaxZiklDays
             End If
@@ -301,7 +301,7 @@ Partial Public Class frmCalendar
         End If
     End Sub
 
-    Private Sub FillCells(ByVal strDate As Date, ByVal blnIsFuture As Boolean, Optional ByVal intFactZiklDays As Integer = 0)
+    Private Sub FillCells(ByVal dtStart As Date, ByVal blnIsFuture As Boolean, Optional ByVal intFactZiklDays As Integer = 0)
 
         Dim intOvulaziaDay As Integer = 14 'При дефолтном значении - день овуляции
 
@@ -324,45 +324,45 @@ Partial Public Class frmCalendar
             End If
         End If
 
-        ' The blnSingleDay = False calls count backward from strDate, so each offset here is days
+        ' The blnForward = False calls count backward from dtStart, so each offset here is days
         ' before the start. The True calls count forward, with 0 being the start day itself.
-        Call FillCellsDay(strDate, False, intOvulaziaDay, intOvulaziaDay, "OvulaziaDay")
-        Call FillCellsDay(strDate, False, 1, 5, "BadDay")
+        Call FillCellsDay(dtStart, False, intOvulaziaDay, intOvulaziaDay, "OvulaziaDay")
+        Call FillCellsDay(dtStart, False, 1, 5, "BadDay")
 
-        Call FillCellsDay(strDate, True, 1, 3, "BadDay")
-        Call FillCellsDay(strDate, False, intOvulaziaDay - 4, intOvulaziaDay + 4, "BabyDay")
+        Call FillCellsDay(dtStart, True, 1, 3, "BadDay")
+        Call FillCellsDay(dtStart, False, intOvulaziaDay - 4, intOvulaziaDay + 4, "BabyDay")
 
-        Call FillCellsDay(strDate, False, intOvulaziaDay - 4, intOvulaziaDay - 1, "BoyDay")
-        Call FillCellsDay(strDate, False, intOvulaziaDay + 1, intOvulaziaDay + 4, "GirlDay")
+        Call FillCellsDay(dtStart, False, intOvulaziaDay - 4, intOvulaziaDay - 1, "BoyDay")
+        Call FillCellsDay(dtStart, False, intOvulaziaDay + 1, intOvulaziaDay + 4, "GirlDay")
 
         If blnIsFuture = True Then
-            Call FillCellsDay(strDate, True, 0, 0, "FirstFutureDay")
+            Call FillCellsDay(dtStart, True, 0, 0, "FirstFutureDay")
         Else
-            Call FillCellsDay(strDate, True, 0, 0, "FirstDay")
+            Call FillCellsDay(dtStart, True, 0, 0, "FirstDay")
         End If
 
-        Call FillCellsDay(strDate, False, 1, 5, "FreeSex")
-        Call FillCellsDay(strDate, True, 1, 4, "FreeSex")
+        Call FillCellsDay(dtStart, False, 1, 5, "FreeSex")
+        Call FillCellsDay(dtStart, True, 1, 4, "FreeSex")
     End Sub
 
-    Private Sub FillCellsDay(ByVal strDate As Date, ByVal blnSingleDay As Boolean, ByVal iFirstDay As Short, ByVal iLastDay As Short, ByVal strWhatIsDay As String)
+    Private Sub FillCellsDay(ByVal dtStart As Date, ByVal blnForward As Boolean, ByVal iFirstDay As Short, ByVal iLastDay As Short, ByVal strWhatIsDay As String)
         Dim i As Short
 
 
-        ' blnSingleDay = True walks forward from strDate and False walks backward. Nothing is
+        ' blnForward = True walks forward from dtStart and False walks backward. Nothing is
         ' marked when iFirstDay > iLastDay. This only sets flags; painting happens later in
         ' InitUser.
         For i = iFirstDay To iLastDay
 
-            If blnSingleDay = True Then
-                If DateValue(strDate.AddDays(i)) <= maxDate And DateValue(strDate.AddDays(i)) >= minDate Then
-                    Call SearchIndexCellInDate(strDate.AddDays(i))
+            If blnForward = True Then
+                If DateValue(dtStart.AddDays(i)) <= maxDate And DateValue(dtStart.AddDays(i)) >= minDate Then
+                    Call SearchIndexCellInDate(dtStart.AddDays(i))
                     If CellIndexInCells <> -1 Then
                         m_Cells(CellIndexInCells).blnWhatIsDay(Array.IndexOf(m_Cells(CellIndexInCells).strWhatIsDay, strWhatIsDay)) = True
                     End If
                 End If
-            ElseIf DateValue(strDate.AddDays(-i)) >= minDate And DateValue(strDate.AddDays(-i)) <= maxDate Then
-                Call SearchIndexCellInDate(strDate.AddDays(-i))
+            ElseIf DateValue(dtStart.AddDays(-i)) >= minDate And DateValue(dtStart.AddDays(-i)) <= maxDate Then
+                Call SearchIndexCellInDate(dtStart.AddDays(-i))
                 If CellIndexInCells <> -1 Then
                     m_Cells(CellIndexInCells).blnWhatIsDay(Array.IndexOf(m_Cells(CellIndexInCells).strWhatIsDay, strWhatIsDay)) = True
                 End If
