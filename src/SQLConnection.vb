@@ -50,12 +50,6 @@ Public Class SQLConnection
 		End Get
 	End Property
 
-	ReadOnly Property UserDataReader(ByVal SQLString As String) As OleDbDataReader
-		Get
-			Return CommandReader(SQLString)
-		End Get
-	End Property
-
 	''' <summary>
 	''' A command on this connection with the values bound, in order, to the ? placeholders.
 	''' </summary>

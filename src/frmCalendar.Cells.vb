@@ -20,10 +20,6 @@ Partial Public Class frmCalendar
     End Sub
 #End Region
 
-    Private Sub FindIndex(ByVal dtDate As Date)
-        SearchIndexCellInDate(dtDate)
-    End Sub
-
     Private Sub SearchIndexCellInDate(ByVal CellDate As Date)
         Dim intIndx As Integer
         Dim StartIntIndx As Integer

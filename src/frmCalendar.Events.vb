@@ -105,7 +105,7 @@ Partial Public Class frmCalendar
         NowTimeTick = NowTimeTick + 1
 
         If NowTimeTick Mod 2 = 1 Then
-            FindIndex(DateValue(Now))
+            SearchIndexCellInDate(DateValue(Now))
             m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex).BackColor = Color.SteelBlue
             CType(m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex), VisualGridElement).BackgroundImage = Nothing
 

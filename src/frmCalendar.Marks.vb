@@ -16,7 +16,7 @@ Partial Public Class frmCalendar
 
         dtDate = #12:00:00 AM#
         lblUserWelcome.Text = "Здравствуйте, " & vbCrLf & strUserLogin & "!"
-        UserDataReader = oledbCon.UserDataReader("select intZikl from tbluserprofile WHERE intUserID = '" & Replace(strUserID, "'", "''") & "'")
+        UserDataReader = oledbCon.CommandReader("select intZikl from tbluserprofile WHERE intUserID = '" & Replace(strUserID, "'", "''") & "'")
 
         If UserDataReader.Read = True Then
             ' An intZikl of 0 selects automatic mode, where the cycle length comes from the
@@ -40,7 +40,7 @@ Partial Public Class frmCalendar
         intMinZikl = 28
         intMidZikl = 28
 
-        UserDataReader = oledbCon.UserDataReader("SELECT dtZikl FROM tblZikl WHERE (intUserID = '" & Replace(strUserID, "'", "''") & "') ORDER BY dtZikl DESC")
+        UserDataReader = oledbCon.CommandReader("SELECT dtZikl FROM tblZikl WHERE (intUserID = '" & Replace(strUserID, "'", "''") & "') ORDER BY dtZikl DESC")
         dtDate = Nothing
         Do While UserDataReader.Read
             ' The first row is the newest start and has no later date to measure to. Each interval
@@ -89,7 +89,7 @@ Partial Public Class frmCalendar
         End If
 
 
-        UserDataReader = oledbCon.UserDataReader("SELECT TOP 1 dtZikl FROM tblZikl WHERE intUserID = '" & Replace(strUserID, "'", "''") & "' ORDER BY dtZikl DESC")
+        UserDataReader = oledbCon.CommandReader("SELECT TOP 1 dtZikl FROM tblZikl WHERE intUserID = '" & Replace(strUserID, "'", "''") & "' ORDER BY dtZikl DESC")
         If UserDataReader.Read = True Then
             dtDate = UserDataReader.Item("dtZikl")
         End If
@@ -120,14 +120,14 @@ Partial Public Class frmCalendar
             ' When the latest start lies beyond the window, only recorded starts are drawn and
             ' nothing is predicted.
             If dtDate > maxDate = True Then
-                UserDataReader = oledbCon.UserDataReader("SELECT dtZikl FROM tblZikl WHERE (intUserID = '" & Replace(strUserID, "'", "''") & "' and (dtZikl>CDate('" & minDate & "')) and (dtZikl<CDate('" & maxDate & "'))) ORDER BY dtZikl")
+                UserDataReader = oledbCon.CommandReader("SELECT dtZikl FROM tblZikl WHERE (intUserID = '" & Replace(strUserID, "'", "''") & "' and (dtZikl>CDate('" & minDate & "')) and (dtZikl<CDate('" & maxDate & "'))) ORDER BY dtZikl")
                 Do While UserDataReader.Read = True
                     Call FillCells(UserDataReader.Item("dtZikl"), False)
                 Loop
                 UserDataReader.Close()
 
             ElseIf dtDate > minDate = True Then
-                UserDataReader = oledbCon.UserDataReader("SELECT dtZikl FROM tblZikl WHERE (intUserID = '" & Replace(strUserID, "'", "''") & "' and (dtZikl>CDate('" & minDate & "')) and (dtZikl<CDate('" & maxDate & "'))) ORDER BY dtZikl")
+                UserDataReader = oledbCon.CommandReader("SELECT dtZikl FROM tblZikl WHERE (intUserID = '" & Replace(strUserID, "'", "''") & "' and (dtZikl>CDate('" & minDate & "')) and (dtZikl<CDate('" & maxDate & "'))) ORDER BY dtZikl")
                 Do While UserDataReader.Read = True
                     Call FillCells(UserDataReader.Item("dtZikl"), False)
                 Loop
@@ -156,7 +156,7 @@ Partial Public Class frmCalendar
 
         End If
 
-        UserDataReader = oledbCon.UserDataReader("SELECT dtDayDate FROM tblComment WHERE intUserID = '" & Replace(strUserID, "'", "''") & "' and dtDayDate>CDate('" & minDate & "') and dtDayDate<CDate('" & maxDate & "') ORDER BY dtDayDate")
+        UserDataReader = oledbCon.CommandReader("SELECT dtDayDate FROM tblComment WHERE intUserID = '" & Replace(strUserID, "'", "''") & "' and dtDayDate>CDate('" & minDate & "') and dtDayDate<CDate('" & maxDate & "') ORDER BY dtDayDate")
 
         Do While UserDataReader.Read = True
             Call FillCellsDay(UserDataReader.Item("dtDayDate"), False, 0, 0, "Comment")
@@ -186,7 +186,7 @@ Partial Public Class frmCalendar
 
         ' Seeds the cycle-day count for cells before the first start in view with the latest start
         ' on or before minDate. If there is none, dtDate keeps its earlier value.
-        UserDataReader = oledbCon.UserDataReader("SELECT dtZikl FROM tblZikl WHERE intUserID = '" & Replace(strUserID, "'", "''") & "' and dtZikl<CDate('" & minDate.AddDays(1) & "') ORDER BY dtZikl DESC")
+        UserDataReader = oledbCon.CommandReader("SELECT dtZikl FROM tblZikl WHERE intUserID = '" & Replace(strUserID, "'", "''") & "' and dtZikl<CDate('" & minDate.AddDays(1) & "') ORDER BY dtZikl DESC")
         If UserDataReader.Read = True Then dtDate = UserDataReader.Item("dtZikl")
         UserDataReader.Close()
         For i = 0 To UBound(m_Cells)
@@ -244,7 +244,7 @@ Partial Public Class frmCalendar
         Dim iUserWindowTop As Integer
 
         If strUserID <> "" And blnLoginOk = True Then
-            UserDataReader = oledbCon.UserDataReader("SELECT * FROM tbluserprofile WHERE intUserID = '" & Replace(strUserID, "'", "''") & "'")
+            UserDataReader = oledbCon.CommandReader("SELECT * FROM tbluserprofile WHERE intUserID = '" & Replace(strUserID, "'", "''") & "'")
             If UserDataReader.Read = True Then
                 ckbBloodDays.Checked = UserDataReader.Item("blnBloodDays")
                 ckbFirstDay.Checked = UserDataReader.Item("blnFirstDay")
