@@ -22,10 +22,8 @@ Partial Public Class frmCalendar
 
     Private Sub SearchIndexCellInDate(ByVal CellDate As Date)
         Dim intIndx As Integer
-        Dim StartIntIndx As Integer
-        StartIntIndx = 0
 
-        For intIndx = StartIntIndx To UBound(m_Cells) - 1
+        For intIndx = 0 To UBound(m_Cells) - 1
             If Not IsNothing(m_Cells(intIndx)) Then
                 If Not IsNothing(m_Cells(intIndx).dtCellDate) And IsDate(m_Cells(intIndx).dtCellDate) Then
                     If m_Cells(intIndx).dtCellDate = CellDate Then

@@ -1,24 +1,10 @@
 Imports Xceed.Grid
 Imports Xceed.SmartUI
-Imports Xceed.Zip
-Imports Xceed.FileSystem
 Imports System.Drawing.Drawing2D
 Imports DevExpress.Utils
 
 Partial Public Class frmCalendar
     Inherits System.Windows.Forms.Form
-
-#Region " GridControls "
-
-#End Region
-
-#Region " UserEntries "
-
-#End Region
-
-#Region " OtherEntries "
-
-#End Region
 
     Private Sub rdbtnAuto_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdbtnAuto.CheckedChanged
         If Not blnFirstLoad And blnLoginOk And Not strUserID = "" Then
@@ -107,7 +93,7 @@ Partial Public Class frmCalendar
         If NowTimeTick Mod 2 = 1 Then
             SearchIndexCellInDate(DateValue(Now))
             m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex).BackColor = Color.SteelBlue
-            CType(m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex), VisualGridElement).BackgroundImage = Nothing
+            m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex).BackgroundImage = Nothing
 
             m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex).Font = New Font("arial", 16, FontStyle.Bold)
             m_grid(GridIndex).DataRows(RowIndex).Cells(CellIndex).ForeColor = Color.White
@@ -228,7 +214,7 @@ Partial Public Class frmCalendar
         Dim Day As Cell = CType(sender, Cell)
 
         If (Not Day.Value = "") And blnLoginOk Then
-            CellDate = m_Cells(DirectCast(Day, GridElement).Tag).dtCellDate
+            CellDate = m_Cells(Day.Tag).dtCellDate
         Else
             Exit Sub
         End If
@@ -316,22 +302,15 @@ Partial Public Class frmCalendar
     Private Sub Day_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim Day As Cell = CType(sender, Cell)
         Dim intI As Integer = 0, intIndexCell As Integer = 0
-        Dim pPositionCursor As System.Drawing.Point
 
         If (Not Day.Value = "") And blnLoginOk Then
-            intIndexCell = 0
-            intIndexCell = CType(Day, GridElement).Tag
+            intIndexCell = Day.Tag
             CellDate = m_Cells(intIndexCell).dtCellDate
-            Dim intX As Integer = Windows.Forms.Cursor.Position.X
-            Dim intY As Integer = Windows.Forms.Cursor.Position.Y
-
-            pPositionCursor.X = intX
-            pPositionCursor.Y = intY
+            Dim pPositionCursor As System.Drawing.Point = Windows.Forms.Cursor.Position
 
             If m_Cells(intIndexCell).blnWhatIsDay(Array.IndexOf(m_Cells(intIndexCell).strWhatIsDay, "Comment")) And Me.ckbComment.Checked Then
                 Dim strText As String = ""
-                Dim strSQL As String = ""
-                strSQL = "SELECT txtComment FROM tblComment WHERE dtDayDate = Cdate('" & CellDate & "') and intUserID = '" & strUserID & "'"
+                Dim strSQL As String = "SELECT txtComment FROM tblComment WHERE dtDayDate = Cdate('" & CellDate & "') and intUserID = '" & strUserID & "'"
                 Dim drComment As System.Data.OleDb.OleDbDataReader = oledbCon.CommandReader(strSQL)
 
                 If drComment.Read Then
@@ -346,8 +325,7 @@ Partial Public Class frmCalendar
                     strText = Mid$(strText, 1, 500) & " ..."
                 End If
 
-                Dim strNewText As String = ""
-                strNewText = FormatStrVbCrlf(strText, 80)
+                Dim strNewText As String = FormatStrVbCrlf(strText, 80)
                 If Not Trim(strNewText) = "" Then
                     ToolTipController1.ShowHint(strNewText, pPositionCursor)
                 End If
@@ -389,8 +367,6 @@ Partial Public Class frmCalendar
     End Sub
 
     Private Sub Day_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim Day As Cell = CType(sender, Cell)
-
         lblStatusDay.Text = "Статус текущего дня"
 
         ToolTipController1.HideHint()
@@ -399,8 +375,7 @@ Partial Public Class frmCalendar
     Private Sub LoginUser()
         SaveUserSettings()
 
-        Dim strAutologinUser As String = ""
-        strAutologinUser = isAutoLogin()
+        Dim strAutologinUser As String = isAutoLogin()
         If Not strAutologinUser = "" Then
             strUserID = strAutologinUser
         End If
@@ -414,7 +389,7 @@ Partial Public Class frmCalendar
 
             frmX.ShowDialog(Me)
 
-            If 1 And Not frmX.cmbUserName1.Text = "" And Not frmX.txtPassword1.Text = "" And blnLoginOk Then
+            If Not frmX.cmbUserName1.Text = "" And Not frmX.txtPassword1.Text = "" And blnLoginOk Then
                 strUserLogin = msUsers(getUserCountByVector(strUserID)).strUserLogin
             End If
         End If

@@ -27,12 +27,8 @@ Partial Public Class frmCalendar
 
             Me.Text = "Женский календарь (версия " + Mid(Application.ProductVersion, 1, 3) & " beta)"
 
-            Dim _
-             MaxSize _
-             As Size = _
-             Screen.PrimaryScreen.WorkingArea.Size
             ' This keeps the form no larger than the primary screen's working area.
-            Me.MaximumSize = MaxSize
+            Me.MaximumSize = Screen.PrimaryScreen.WorkingArea.Size
 
             ''' Find & Create Work Data
             FindDB2()
@@ -45,24 +41,13 @@ Partial Public Class frmCalendar
             ' profile until a user is set.
             strUserID = ""
             strUserLogin = ""
-            Dim intCnt As Integer
             oledbCon.Connection("", True)
-            intCnt =
-             oledbCon.CommandScalar(
-              "SELECT count(id) FROM tblVersion")
             ' tblVersion keeps a single row with id 1. It is inserted when the table is empty and
             ' updated after that.
-            If intCnt < 1 Then
-                oledbCon.CommandNonQuery(
-                 "INSERT INTO tblVersion (id, version)VALUES (1,'" &
-                  Application.ProductVersion.ToString() & "')")
-
+            If oledbCon.CommandScalar("SELECT count(id) FROM tblVersion") < 1 Then
+                oledbCon.CommandNonQuery("INSERT INTO tblVersion (id, version)VALUES (1,'" & Application.ProductVersion & "')")
             Else
-                oledbCon.CommandNonQuery(
-                 "UPDATE tblVersion SET " & _
-                 "version = '" + Application.ProductVersion.ToString() + _
-                 "' WHERE id=1")
-
+                oledbCon.CommandNonQuery("UPDATE tblVersion SET version = '" + Application.ProductVersion + "' WHERE id=1")
             End If
 
             Call GridsInit()
@@ -182,36 +167,25 @@ Partial Public Class frmCalendar
             dataRow.CanBeSelected = False
             dataRow.Height = 32
             For i = 0 To 6
-                CType(dataRow, Xceed.Grid.CellRow).Cells(i).Value = ""
+                dataRow.Cells(i).Value = ""
 
-                CType(dataRow,
-                Xceed.Grid.CellRow).Cells(i).HorizontalAlignment =
-                 Xceed.Grid.HorizontalAlignment.Right
-                CType(dataRow,
-                Xceed.Grid.CellRow).Cells(i).VerticalAlignment =
-                 Xceed.Grid.VerticalAlignment.Top
-                CType(dataRow,
-                Xceed.Grid.CellRow).Cells(i).BackgroundImageAlignment =
-                 ContentAlignment.BottomCenter
-                CType(dataRow,
-                Xceed.Grid.CellRow).Cells(i).Font = _
-                 New Font("ARIAL", 10, FontStyle.Bold)
+                dataRow.Cells(i).HorizontalAlignment = Xceed.Grid.HorizontalAlignment.Right
+                dataRow.Cells(i).VerticalAlignment = Xceed.Grid.VerticalAlignment.Top
+                dataRow.Cells(i).BackgroundImageAlignment = ContentAlignment.BottomCenter
+                dataRow.Cells(i).Font = New Font("ARIAL", 10, FontStyle.Bold)
                 intCounter += 1
 
                 m_Cells(intCounter) = New clsCellGridInfo
                 m_Cells(intCounter).intParentGridIndex = GridIndex
                 m_Cells(intCounter).intCellIndexRow = rows - 1
                 m_Cells(intCounter).intCellIndexCol = i
-                AddHandler CType(dataRow, Xceed.Grid.CellRow).Cells(i).MouseDown, _
-                 AddressOf Day_mousedown
-                AddHandler CType(dataRow, Xceed.Grid.CellRow).Cells(i).MouseEnter, _
-                 AddressOf Day_MouseEnter
-                AddHandler CType(dataRow, Xceed.Grid.CellRow).Cells(i).MouseLeave, _
-                 AddressOf Day_MouseLeave
+                AddHandler dataRow.Cells(i).MouseDown, AddressOf Day_mousedown
+                AddHandler dataRow.Cells(i).MouseEnter, AddressOf Day_MouseEnter
+                AddHandler dataRow.Cells(i).MouseLeave, AddressOf Day_MouseLeave
                 ' Every day cell gets its own mouse and key handlers, which find the cell's data
                 ' through the cell Tag set in FillGrid.
-                AddHandler CType(dataRow, Xceed.Grid.CellRow).Cells(i).KeyPress, AddressOf Day_KeyPress
-                CType(dataRow, Xceed.Grid.CellRow).EndEdit()
+                AddHandler dataRow.Cells(i).KeyPress, AddressOf Day_KeyPress
+                dataRow.EndEdit()
 
             Next
         Next
@@ -246,7 +220,6 @@ Partial Public Class frmCalendar
         ' The year for each grid is stored, since a nine-month span can cross into the next year.
         gridYears(iGridIndex) = intYear
         Dim headerTextRow As Xceed.Grid.TextRow
-        headerTextRow = New Xceed.Grid.TextRow
         If iGridIndex = 0 Then
             lblCurrentPeriod.Text = "Текущий период: " & MonthName(intMonth)
             ' Grid 0 sets the label for the nine-month span. Month 5 gives 5 + 8 = 13, so the span
@@ -297,7 +270,7 @@ Partial Public Class frmCalendar
                     m_grid(iGridIndex).DataRows(iRow).Cells(iCol).Value = CStr(intCountCurrentDay)
                     'Set Color Day & weekDay
                     m_grid(iGridIndex).DataRows(iRow).Cells(iCol).BackColor = Color.White
-                    m_Cells(intCounter).intCellValue = CType(intCountCurrentDay, Short)
+                    m_Cells(intCounter).intCellValue = intCountCurrentDay
                     ' Today gets a larger font and SteelBlue, which take the place of the weekend
                     ' color.
                     If intCountCurrentDay = DatePart("d", Now) And _
@@ -329,11 +302,11 @@ Partial Public Class frmCalendar
                     m_Cells(intCounter).intCellValue = 0
                     ' Blank cells get DateTime.MinValue and value 0, which separates them from
                     ' real days.
-                    m_Cells(intCounter).dtCellDate = CType(Nothing, DateTime)
+                    m_Cells(intCounter).dtCellDate = Nothing
                     m_grid(iGridIndex).DataRows(iRow).Cells(iCol).Tag = intCounter
                 End If
-                m_Cells(intCounter).intCellMonth = CType(intMonth, Short)
-                m_Cells(intCounter).intCellYear = CType(intYear, Short)
+                m_Cells(intCounter).intCellMonth = intMonth
+                m_Cells(intCounter).intCellYear = intYear
                 m_grid(iGridIndex).DataRows(iRow).Cells(iCol).BackgroundImage = Nothing
 
             Next
@@ -344,7 +317,7 @@ Partial Public Class frmCalendar
         ' must have at least as many entries.
         For intCell = 0 To intCounter
             For intFlag = 0 To UBound(m_Cells(intCell).strWhatIsDay, 1)
-                m_Cells(intCell).blnWhatIsDay(intFlag) = CType(Nothing, Boolean)
+                m_Cells(intCell).blnWhatIsDay(intFlag) = False
             Next
         Next
 
@@ -497,25 +470,25 @@ Partial Public Class frmCalendar
 
                     ' Each checkbox's Tag must hold the column-name suffix after "bln". Checked is
                     ' concatenated as True or False. Single quotes in the user ID are doubled.
-                    oledbCon.CommandNonQuery(("UPDATE tbluserprofile SET bln" & objCheckBox.Tag & " = " & _
+                    oledbCon.CommandNonQuery("UPDATE tbluserprofile SET bln" & objCheckBox.Tag & " = " & _
                      objCheckBox.Checked & " WHERE intUserID = '" & strUserID.Replace("'", "''") & _
-                     "'"))
+                     "'")
 
             End Select
 
         End If
-        intMonth = CShort((cmbMonth.SelectedIndex + 1))
-        intYear = CShort(nmudYears.Value)
+        intMonth = cmbMonth.SelectedIndex + 1
+        intYear = nmudYears.Value
         ' All nine grids are refilled even when fewer are visible, so a resize can show more
         ' months without a refill. Months roll into the next year. For example, starting at
         ' November 2024, the grids show November 2024 through July 2025.
         For iGrid = 0 To 8
             If intMonth > 12 Then
                 intMonth = 1
-                intYear = CShort((intYear + 1))
+                intYear = intYear + 1
             End If
             Call FillGrid(iGrid, intMonth, intYear)
-            intMonth = CShort((intMonth + 1))
+            intMonth = intMonth + 1
         Next
         If blnLoginOk And Not strUserID = "" Then
             InitUser()

@@ -14,7 +14,6 @@ Partial Public Class frmCalendar
         Dim UserDataReader As OleDbDataReader
         Dim j As Integer
 
-        dtDate = #12:00:00 AM#
         lblUserWelcome.Text = "Здравствуйте, " & vbCrLf & strUserLogin & "!"
         UserDataReader = oledbCon.CommandReader("select intZikl from tbluserprofile WHERE intUserID = '" & Replace(strUserID, "'", "''") & "'")
 
@@ -63,7 +62,7 @@ Partial Public Class frmCalendar
         If iZiklDaysSum > 0 And iZiklDaysCount > 0 Then
             ' Only intervals strictly between intMinZiklDays and intMaxZiklDays count. Intervals
             ' 28 and 29 give 28.5, which Math.Round makes 28.
-            intMidZikl = Math.Round(Math.Round(iZiklDaysSum / iZiklDaysCount))
+            intMidZikl = Math.Round(iZiklDaysSum / iZiklDaysCount)
             If intMidZikl > intMaxZiklDays Then
                 intMidZikl = intMaxZiklDays
             End If
