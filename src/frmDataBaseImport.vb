@@ -53,10 +53,10 @@ Public Class frmDataBaseImport
         Try
             If rdbImportZip.Checked Then ImportZip() Else ImportBase()
         Catch ex As Exception
-            MsgBox("Файл " & txtFileName.Text & " не является базой данных программы или WCA-архивом. Данные не изменены.", 16, "Ошибка импорта")
+            MsgBox("Файл " & txtFileName.Text & " не является базой данных программы или WCA-архивом. Данные не изменены.", MsgBoxStyle.Critical, "Ошибка импорта")
             Exit Sub
         End Try
-        MsgBox("Импорт данных завершен.", 64, "Импорт")
+        MsgBox("Импорт данных завершен.", MsgBoxStyle.Information, "Импорт")
         Me.Close()
     End Sub
 

@@ -52,7 +52,7 @@ Public Class frmExportDBtoZip
                 End If
             Next
         End Using
-        MsgBox("Данные сохранены в архив " & txtFileName.Text, 64, "Экспорт завершен")
+        MsgBox("Данные сохранены в архив " & txtFileName.Text, MsgBoxStyle.Information, "Экспорт завершен")
         Me.Close()
     End Sub
 

@@ -74,7 +74,7 @@ Public Class frmUserEdit
                     strResult &= "Имя успешно изменено" & ControlChars.CrLf
                 Else
                     bIsChacksComplited = False
-                    MsgBox("Данное имя уже занято. Выберите другое имя, либо оставте предыдущее", 16, "Невозможно изменить имя")
+                    MsgBox("Данное имя уже занято. Выберите другое имя, либо оставте предыдущее", MsgBoxStyle.Critical, "Невозможно изменить имя")
                 End If
             End If
             'блок изменения пароля
@@ -87,21 +87,21 @@ Public Class frmUserEdit
                 strResult &= "Пароль успешно изменен" & ControlChars.CrLf
             ElseIf txtUserPWD.Text <> txtRepeatPWD.Text Then
                 bIsChacksComplited = False
-                MsgBox("Поля 'Новый пароль' и 'Повтор пароля' должны быть одинаковы.", 16, "Невозможно изменить пароль")
+                MsgBox("Поля 'Новый пароль' и 'Повтор пароля' должны быть одинаковы.", MsgBoxStyle.Critical, "Невозможно изменить пароль")
             End If
             'блок автологина
             If ckbAutoLogin.Checked And isAutoLogin() <> strUserID Then
                 ' Automatic sign-in is changed only when the check box disagrees with its current
                 ' owner.
                 If Not setAutoLogin(intUserCount) Then
-                    MsgBox("Ошибка при установке автологина", 16, "Неизвестная ошибка")
+                    MsgBox("Ошибка при установке автологина", MsgBoxStyle.Critical, "Неизвестная ошибка")
                     bIsChacksComplited = False
                 Else
                     strResult &= "Автологин установлен"
                 End If
             ElseIf Not ckbAutoLogin.Checked And isAutoLogin() = strUserID Then
                 If Not deleteAutoLogin(intUserCount) Then
-                    MsgBox("Ошибка при удалении автологина. За инструкциями по удалению автологина вручную обращайтесь к справке.", 16, "Неизвестная ошибка")
+                    MsgBox("Ошибка при удалении автологина. За инструкциями по удалению автологина вручную обращайтесь к справке.", MsgBoxStyle.Critical, "Неизвестная ошибка")
                     bIsChacksComplited = False
                 Else
                     strResult &= "Автологин снят"
@@ -109,7 +109,7 @@ Public Class frmUserEdit
             End If
 
             If strResult <> "" Then
-                MsgBox(strResult, 64, "Результат сохранения")
+                MsgBox(strResult, MsgBoxStyle.Information, "Результат сохранения")
             End If
 
             ' Each successful step was already written by writeUserProfiles, so a later failure
@@ -118,7 +118,7 @@ Public Class frmUserEdit
                 Me.Close()
             End If
         Else
-            MsgBox("Вы ввели неверный пароль. Данные не были изменены", 64, "Пароль неверен")
+            MsgBox("Вы ввели неверный пароль. Данные не были изменены", MsgBoxStyle.Information, "Пароль неверен")
         End If
     End Sub
 

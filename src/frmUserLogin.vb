@@ -52,12 +52,12 @@ Public Class frmUserLogin
         Dim intUserCount As Integer = getUserCountByName(strName)
 
         If strName = "" Or txtPassword1.Text = "" Then
-            MsgBox("Введите имя и пароль.", 64, "Вход в программу")
+            MsgBox("Введите имя и пароль.", MsgBoxStyle.Information, "Вход в программу")
             Exit Sub
         End If
         If intUserCount > 0 Then
             If getHashWithKey(txtPassword1.Text, "<hash-key>") <> msUsers(intUserCount).btUserPassword Then
-                MsgBox("Вы ввели неверный пароль.", 16, "Пароль неверен")
+                MsgBox("Вы ввели неверный пароль.", MsgBoxStyle.Critical, "Пароль неверен")
                 Exit Sub
             End If
         ElseIf MsgBox("Пользователь """ & strName & """ не найден. Создать нового пользователя?", vbYesNo, "Новый пользователь") = vbYes Then
