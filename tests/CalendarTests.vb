@@ -1,4 +1,4 @@
-''' <summary>The calendar jobs of the main window: marks, predictions, statistics, navigation, layout, settings.</summary>
+''' <summary>The main window: marks, predictions, statistics, navigation, layout, settings.</summary>
 <Collection("ui")>
 Public Class CalendarTests
 
